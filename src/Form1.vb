@@ -37,7 +37,7 @@ Public Class Form1
             Gen.References.Add("WindowsApplication2.exe")
             Gen.Generate("xmlfile2.xml", "final2.xml", lst)
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
